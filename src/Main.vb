@@ -191,9 +191,9 @@ Public Class Main
             Dim bmp As Bitmap = CapturarImagem()
             SaveSetting("WebCam", "Settings", "CaminhoImagem", fbd1.SelectedPath)
             Try
-                ' The file is named from Now.Ticks, for example "<pasta>\635000000000000000.jpg",
+                ' The file is named from Now.Ticks inside the folder, for example "<pasta>/635000000000000000.jpg",
                 ' and is saved only when "Obter Imagem" is checked and security mode is on.
-                If chkPegaImagem.Checked And habilitaCamara = True Then bmp.Save(fbd1.SelectedPath & "\" & Now.Ticks & ".jpg", Imaging.ImageFormat.Jpeg)
+                If chkPegaImagem.Checked And habilitaCamara = True Then bmp.Save(IO.Path.Combine(fbd1.SelectedPath, Now.Ticks & ".jpg"), Imaging.ImageFormat.Jpeg)
             Catch
                 Throw
             End Try
