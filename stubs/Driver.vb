@@ -6,7 +6,7 @@ Public Module Driver
         Dim folder As String = Environment.GetEnvironmentVariable("WEBCAM_CAMERAS")
         If String.IsNullOrEmpty(folder) Then Return New String() {}
         Dim pictures As String() = Array.FindAll(IO.Directory.GetFiles(folder), _
-            Function(f) ".bmp .gif .jpeg .jpg .png".Contains(IO.Path.GetExtension(f).ToLowerInvariant()))
+            Function(f) Array.IndexOf({".bmp", ".gif", ".jpeg", ".jpg", ".png"}, IO.Path.GetExtension(f).ToLowerInvariant()) >= 0)
         Array.Sort(pictures, StringComparer.Ordinal)
         Return pictures
     End Function
