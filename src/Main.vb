@@ -61,6 +61,7 @@ Public Class Main
         If btnIniciar.Text = "Iniciar" Then
             CaptureMod.iDevice = cboCameras.SelectedIndex
             AbrirJanelaVisualizacao()
+            If hHwnd = 0 Then Exit Sub
             cboCameras.Enabled = False
             btnHabilitarSeguranca.Enabled = True
             btnIniciar.Text = "Parar"
@@ -99,6 +100,7 @@ Public Class Main
             Else
 
                 CaptureMod.DestroyWindow(hHwnd)
+                hHwnd = 0
 
             End If
         Catch ex As Exception
@@ -131,10 +133,10 @@ Public Class Main
             1054, 0, 0)
 
         ' The frame is read back from the clipboard after the capture message; Nothing is returned
-        ' when the clipboard holds no bitmap.
+        ' when the clipboard is empty or holds no bitmap.
         iData = Clipboard.GetDataObject()
 
-        If iData.GetDataPresent(GetType(System.Drawing.Bitmap)) Then
+        If Not iData Is Nothing AndAlso iData.GetDataPresent(GetType(System.Drawing.Bitmap)) Then
             objBmp = CType(iData.GetData(GetType(System.Drawing.Bitmap)), Bitmap)
         End If
         Return objBmp
@@ -175,13 +177,16 @@ Public Class Main
             ' The path is saved before playback, so it persists even if the file fails to play.
             SaveSetting("WebCam", "Settings", "CaminhoAviso", ofd1.FileName)
             Try
-                ' BackgroundLoop keeps repeating until playback is stopped; playback errors are
+                ' BackgroundLoop keeps repeating until Tocar Som is unchecked; playback errors are
                 ' ignored.
                 If chkTocarSom.Checked And Not ofd1.FileName Is Nothing Then My.Computer.Audio.Play(ofd1.FileName, AudioPlayMode.BackgroundLoop)
             Catch
             End Try
 
         End If
+    End Sub
+    Private Sub chkTocarSom_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkTocarSom.CheckedChanged
+        If Not chkTocarSom.Checked Then My.Computer.Audio.Stop()
     End Sub
 #End Region
 #Region "Salvar Imagens Capturadas"
@@ -192,10 +197,12 @@ Public Class Main
             SaveSetting("WebCam", "Settings", "CaminhoImagem", fbd1.SelectedPath)
             Try
                 ' The file is named from Now.Ticks inside the folder, for example "<pasta>/635000000000000000.jpg",
-                ' and is saved only when "Obter Imagem" is checked and security mode is on.
-                If chkPegaImagem.Checked And habilitaCamara = True Then bmp.Save(IO.Path.Combine(fbd1.SelectedPath, Now.Ticks & ".jpg"), Imaging.ImageFormat.Jpeg)
+                ' and is saved only when "Obter Imagem" is checked, security mode is on and a frame was captured.
+                If chkPegaImagem.Checked And habilitaCamara = True And Not bmp Is Nothing Then bmp.Save(IO.Path.Combine(fbd1.SelectedPath, Now.Ticks & ".jpg"), Imaging.ImageFormat.Jpeg)
             Catch
                 Throw
+            Finally
+                If Not bmp Is Nothing Then bmp.Dispose()
             End Try
         End If
     End Sub

@@ -176,6 +176,17 @@ Public Class MainTests
         Answer(Sub(dialog) Press(dialog, "OK"))
         form.btnProcurarImagem.PerformClick()
         Assert.Single(IO.Directory.GetFiles(photos))
+
+        ' Security mode stays on after Parar, when a capture finds no bitmap on the clipboard, or nothing at all.
+        form.btnHabilitarSeguranca.PerformClick()
+        form.btnIniciar.PerformClick()
+        Clipboard.SetDataObject(New DataObject("texto"))
+        Answer(Sub(dialog) Press(dialog, "OK"))
+        form.btnProcurarImagem.PerformClick()
+        Clipboard.Clear()
+        Answer(Sub(dialog) Press(dialog, "OK"))
+        form.btnProcurarImagem.PerformClick()
+        Assert.Single(IO.Directory.GetFiles(photos))
     End Sub
 
     <Fact>
