@@ -74,9 +74,6 @@ Public Class Main
     End Sub
     Private Sub AbrirJanelaVisualizacao()
         Try
-            Dim intAlt As Integer = picCaptura.Height
-            Dim intLarg As Integer = picCaptura.Width
-
             hHwnd = CaptureMod.capCreateCaptureWindowA(CStr(iDevice), _
                           &H50000000, 0, 0, 640, CShort(480), _
                           picCaptura.Handle.ToInt32, 0)
