@@ -75,7 +75,7 @@ Public Class Main
     Private Sub AbrirJanelaVisualizacao()
         Try
             hHwnd = CaptureMod.capCreateCaptureWindowA(CStr(iDevice), _
-                          &H50000000, 0, 0, 640, CShort(480), _
+                          &H50000000, 0, 0, 640, 480, _
                           picCaptura.Handle.ToInt32, 0)
 
             If CaptureMod.SendMessage(hHwnd, _

@@ -29,10 +29,9 @@ static int call_int(const char *name, int count, void **args)
     return *(int *)mono_object_unbox(call(name, count, args));
 }
 
-int capGetDriverDescriptionA(short index, char *name, int cbName, char *version, int cbVersion)
+int capGetDriverDescriptionA(int index, char *name, int cbName, char *version, int cbVersion)
 {
-    int camera = index;
-    void *args[] = { &camera };
+    void *args[] = { &index };
     MonoString *description = (MonoString *)call("Description", 1, args);
     if (!description)
         return 0;
@@ -42,10 +41,9 @@ int capGetDriverDescriptionA(short index, char *name, int cbName, char *version,
     return 1;
 }
 
-int capCreateCaptureWindowA(const char *title, int style, int x, int y, int width, short height, int parent, int id)
+int capCreateCaptureWindowA(const char *title, int style, int x, int y, int width, int height, int parent, int id)
 {
-    int h = height;
-    void *args[] = { &parent, &x, &y, &width, &h };
+    void *args[] = { &parent, &x, &y, &width, &height };
     return call_int("CreateWindow", 5, args);
 }
 
