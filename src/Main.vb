@@ -6,7 +6,7 @@ Public Class Main
     ''' True while security mode is on; it gates snapshot saving.
     ''' </summary>
     Dim habilitaCamara As Boolean = False
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             If WindowState = FormWindowState.Maximized Then WindowState = FormWindowState.Normal
             CarregaListaDispositivo()
@@ -117,7 +117,7 @@ Public Class Main
 
     End Sub
 
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If btnIniciar.Text = "Parar" Then
             FecharJanelaVisualizacao()
         End If
